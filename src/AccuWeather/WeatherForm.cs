@@ -195,16 +195,16 @@ namespace AccuWeather
 		public WeatherForm()
 		{
 			InitializeComponent();
-            // CodeBase gives the full path of the assembly, and only its directory with a trailing
-            // backslash is kept. All images, cities.dat and the per-city cache files are resolved
+            // CodeBase gives the address of the assembly; its local path's directory with a trailing
+            // separator is kept. All images, cities.dat and the per-city cache files are resolved
             // against it.
-            ProgPath = this.GetType().Assembly.GetName().CodeBase;
-            ProgPath = Path.GetDirectoryName(ProgPath) + '\\';
+            ProgPath = new Uri(this.GetType().Assembly.GetName().CodeBase).LocalPath;
+            ProgPath = Path.GetDirectoryName(ProgPath) + Path.DirectorySeparatorChar;
 
-            SrchBtn.Image = new Bitmap(ProgPath + "Images\\Search.png");
-            CurrentBtn.Image = new Bitmap(ProgPath + "Images\\Back.png");
-            DayIndImg.Image = new Bitmap(ProgPath + "Images\\Indicator.png");
-            AccuImg.Image = new Bitmap(ProgPath + "Images\\AccuWeather.png");
+            SrchBtn.Image = new Bitmap(ProgPath + "Images" + Path.DirectorySeparatorChar + "Search.png");
+            CurrentBtn.Image = new Bitmap(ProgPath + "Images" + Path.DirectorySeparatorChar + "Back.png");
+            DayIndImg.Image = new Bitmap(ProgPath + "Images" + Path.DirectorySeparatorChar + "Indicator.png");
+            AccuImg.Image = new Bitmap(ProgPath + "Images" + Path.DirectorySeparatorChar + "AccuWeather.png");
             
 			StreamReader SR = null;
 			try
@@ -264,7 +264,7 @@ namespace AccuWeather
 			}
 			// The bitmap is cloned and the copy from the file is disposed, so the PNG file is not
 			// held open. The previous image is disposed to release its native memory.
-			Bitmap B = new Bitmap(ProgPath + "Images\\" + Index + ".png");
+			Bitmap B = new Bitmap(ProgPath + "Images" + Path.DirectorySeparatorChar + Index + ".png");
 			if(Dest.Image != null)
 			{
 				Dest.Image.Dispose();
@@ -283,7 +283,7 @@ namespace AccuWeather
 			{
 				throw new ArgumentException("Index");
 			}
-			Bitmap B = new Bitmap(ProgPath + "Images\\" + Index + "S.png");
+			Bitmap B = new Bitmap(ProgPath + "Images" + Path.DirectorySeparatorChar + Index + "S.png");
 			PictureBox CIcon = null;
 			if(Dest == 0){CIcon = OtherImgD1;}
 			if(Dest == 1){CIcon = OtherImgN1;}
