@@ -44,7 +44,7 @@ Public Class FrmWeather
         'Get the weather desctiption for the selected date 
         lblDesc.Text = W_Desc(J)
         'Display the corresponding image for the index selected date
-        picForcast.Image = Image.FromFile(MyPath & "\" & W_Image(J))
+        picForcast.Image = Image.FromFile(IO.Path.Combine(MyPath, W_Image(J)))
     End Sub
 
     ''' <summary>
