@@ -85,9 +85,7 @@ namespace WeatherServer
 					}
 					string Target = RequestLine.Length > 1 ? RequestLine[1] : "/";
 					// An origin-form target ("/path") is taken relative to the Host header.
-					Uri Address;
-					if (!Uri.TryCreate(Target, UriKind.Absolute, out Address))
-						Address = new Uri("http://" + Host + Target);
+					Uri Address = new Uri(Target.StartsWith("/") ? "http://" + Host + Target : Target);
 					string FileName = FileFor(Address);
 					bool Found = RequestLine[0] == "GET" && File.Exists(FileName);
 					byte[] Body = Found ? File.ReadAllBytes(FileName) : Encoding.ASCII.GetBytes("Not found\n");
