@@ -1233,7 +1233,7 @@ namespace AccuWeather
 			{
 				return;
 			}
-			Process.Start("\\Windows\\iexplore.exe", Forecast15URL);
+			Process.Start("\\Windows\\iexplore.exe", CurrentURL);
 		}
 
 		private void HourMn_Click(object sender, System.EventArgs e)
