@@ -119,7 +119,7 @@ namespace Weather
         /// </summary>
         public string CleanInvalidXmlChars(string text)
         {
-            string re = @"[^\x0D\x20-\xD7FF\xE000-\xFFFD\x10000-x10FFFF\u4e00-\u9fa5]";
+            string re = @"[^\u000D\u0020-\uD7FF\uE000-\uFFFD\uD800-\uDFFF\u4e00-\u9fa5]";
             return Regex.Replace(text, re, "");
         }
 
