@@ -60,18 +60,21 @@ namespace Weather
             string username = e.UserState.ToString();
             var stream = e.Result;
 
-            // The response is decoded as GB2312 in reads of up to 10 * 1024 = 10240 bytes,
-            // appended in order.
+            // The response is read in reads of up to 10 * 1024 = 10240 bytes, appended in order,
+            // and decoded as GB2312 once whole, so no character is split between two reads.
             var bytestorage = new byte[10 * 1024];
             var numberofBytes = 0;
+            var bytes = new System.IO.MemoryStream();
 
             var gb2312Encoding = new HtmlExtractor.Gb2312Encoding();
             var str = "";
 
             while ((numberofBytes = stream.Read(bytestorage, 0, 10 * 1024)) > 0)
             {
-                str += gb2312Encoding.GetString(bytestorage, 0, numberofBytes);
+                bytes.Write(bytestorage, 0, numberofBytes);
             }
+            stream.Close();
+            str = gb2312Encoding.GetString(bytes.ToArray(), 0, (int)bytes.Length);
 
             //Xml文件流
             XML_Value_Class XmlValue = new XML_Value_Class();//新建数据类
