@@ -742,8 +742,8 @@ namespace AccuWeather
 		{
 			string XML = null;
 			string NM, S, L;
-			// Spaces in the typed name become "+" for the query string.
-			string URL = "http://vwidget.accuweather.com/widget/vista2/locate_city.asp?location=" + CityCombo.Text.Replace(' ', '+');
+			// The typed name is escaped for the query string, its spaces as "+".
+			string URL = "http://vwidget.accuweather.com/widget/vista2/locate_city.asp?location=" + Uri.EscapeDataString(CityCombo.Text).Replace("%20", "+");
 			WebResponse Res = null;
 			StreamReader SR = null;
 			Cursor.Current = Cursors.WaitCursor;
