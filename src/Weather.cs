@@ -46,13 +46,15 @@ public class Weather
     {
         StringBuilder strBuild = new StringBuilder();
 
-        StreamReader reader = new StreamReader(filename,Encoding.Default);
-        string line;
-        while ((line = reader.ReadLine()) != null)
+        using (StreamReader reader = new StreamReader(filename,Encoding.Default))
         {
-            // ReadLine drops line endings, so lines are rejoined with "\n" before the regex
-            // matching.
-            strBuild.Append(line + "\n");
+            string line;
+            while ((line = reader.ReadLine()) != null)
+            {
+                // ReadLine drops line endings, so lines are rejoined with "\n" before the regex
+                // matching.
+                strBuild.Append(line + "\n");
+            }
         }
         data = strBuild.ToString();
     }
@@ -186,7 +188,7 @@ public class Weather
         if (detaildata == null) return;
 
         DateTime now = DateTime.Now;
-        // The shifted date is used both in the heading and in the timestamp at the bottom.
+        // The shifted date is used in the heading; the timestamp at the bottom is the time of the report.
         now = now.AddDays(1);
         string info = "明天：" + now.Year + "年" + now.Month + "月" + now.Day + "日" + cityname + "的天气预报：\n";
         info += "-------------------------------------------\n";
@@ -194,7 +196,7 @@ public class Weather
         info += "风  力:" + detaildata[1] + "\n";
         info += "紫外线:" + detaildata[2] + "\n";
         info += "-------------------------------------------\n";
-        info += ConfigurationManager.AppSettings["Author"] + now.ToString();
+        info += ConfigurationManager.AppSettings["Author"] + DateTime.Now.ToString();
         MessageBox.Show(info, "天气预报[" + cityname + "]", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
     }
 }
