@@ -21,18 +21,22 @@ using Weather.JsonSerializer;namespace Weather.Weathers
             req.Method = "GET";
             //½»»¥HTTPÏÞ¶¨Á˱ØÐëÊ¹ÓÃHttpWebResponseÀà
             HttpWebResponse response = (HttpWebResponse)req.GetResponse();
-            //»ñÈ¡ÏìÓ¦Á÷
-            Stream stream = response.GetResponseStream();
-            // The body is always decoded as UTF-8, whatever charset the response declares.
-            Encoding encoding = Encoding.GetEncoding("utf-8");
-            StreamReader sr = new StreamReader(stream, encoding);
-            //¶ÁÈ¡Êä³öÁ÷
-            string weatherJson = sr.ReadToEnd();
-            // Only closed on success; an exception from the read leaves the reader and response
-            // open.
-            sr.Close();
-            response.Close();
-            return weatherJson;
+            try
+            {
+                //»ñÈ¡ÏìÓ¦Á÷
+                Stream stream = response.GetResponseStream();
+                // The body is always decoded as UTF-8, whatever charset the response declares.
+                Encoding encoding = Encoding.GetEncoding("utf-8");
+                StreamReader sr = new StreamReader(stream, encoding);
+                //¶ÁÈ¡Êä³öÁ÷
+                string weatherJson = sr.ReadToEnd();
+                sr.Close();
+                return weatherJson;
+            }
+            finally
+            {
+                response.Close();
+            }
         }
         /// <summary>
         /// ¸ù¾Ý³ÇÊÐÎÄ¼þÃû³éÈ¡³ÇÊÐ×âÁÞ³µ³ÌÐòÉú³ÉµÄ³ÇÊÐIDÒÔ¼°³ÇÊÐ´úÂë
@@ -47,6 +51,7 @@ using Weather.JsonSerializer;namespace Weather.Weathers
             // The DTD is skipped rather than processed.
             reader.DtdProcessing = DtdProcessing.Ignore;
             doc.Load(reader);
+            reader.Close();
             string url = null;
             if (doc.HasChildNodes)
             {
