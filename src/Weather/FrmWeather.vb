@@ -59,6 +59,7 @@ Public Class FrmWeather
         Dim I As Integer
         '   Select a font to write text on the panel.
         Dim TextFont As New System.Drawing.Font("Courier New", 12)
+        Dim ChartGraphics As Graphics = panChart.CreateGraphics()
         '  Panel panChart will be used to draw rectangles for each forecast for days 0 to 7 of the weather arrays
         For I = 0 To FC_Low.Length - 1
             ' Draw a rectangle on the panel for each forecast; the rectangle's
@@ -74,16 +75,16 @@ Public Class FrmWeather
             '  Construct the rectangles by progressively dropping the Y position
             '  of the upper left corner so that each successive rectangle is
             '  placed immediately below the last one; then fill.
-            panChart.CreateGraphics().FillRectangle(Brushes.MidnightBlue, 0, 50 * I, FC_High(I) * 5, 45)
+            ChartGraphics.FillRectangle(Brushes.MidnightBlue, 0, 50 * I, FC_High(I) * 5, 45)
             ' Draw the rectangle's outline.
-            panChart.CreateGraphics.DrawRectangle(Pens.Black, 0, 50 * I, FC_High(I) * 5, 45)
+            ChartGraphics.DrawRectangle(Pens.Black, 0, 50 * I, FC_High(I) * 5, 45)
 
 
             'Draw another rectangles within the above
             ' constructs the rectangles by progressively dropping the Y position 
-            panChart.CreateGraphics().FillRectangle(Brushes.DarkSlateBlue, 0, 50 * I, FC_Low(I) * 5, 45)
+            ChartGraphics.FillRectangle(Brushes.DarkSlateBlue, 0, 50 * I, FC_Low(I) * 5, 45)
             ' Draw the rectangle's outline.
-            panChart.CreateGraphics.DrawRectangle(Pens.Black, 0, 50 * I, FC_Low(I) * 5, 45)
+            ChartGraphics.DrawRectangle(Pens.Black, 0, 50 * I, FC_Low(I) * 5, 45)
 
             ' Now put the text on each rectangle
             '
@@ -93,11 +94,13 @@ Public Class FrmWeather
             '         3. A brush to "cover" the paint.
             '         4. The X position for the upper left corner.
             '         5. The Y position for the upper left corner.
-            panChart.CreateGraphics().DrawString(FC_Low(I), TextFont, Brushes.AntiqueWhite, FC_Low(I) * 5 - 25, 50 * I + 5)
+            ChartGraphics.DrawString(FC_Low(I), TextFont, Brushes.AntiqueWhite, FC_Low(I) * 5 - 25, 50 * I + 5)
             ' Labels sit 25 pixels inside each bar's end, so 59 is drawn at x = 270.
-            panChart.CreateGraphics().DrawString(FC_High(I), TextFont, Brushes.AntiqueWhite, FC_High(I) * 5 - 25, 50 * I + 5)
+            ChartGraphics.DrawString(FC_High(I), TextFont, Brushes.AntiqueWhite, FC_High(I) * 5 - 25, 50 * I + 5)
 
         Next
+        ChartGraphics.Dispose()
+        TextFont.Dispose()
     End Sub
 
     ''' <summary>
@@ -105,7 +108,9 @@ Public Class FrmWeather
     ''' </summary>
     Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClear.Click
         ' Clear the chart by panChart
-        panChart.CreateGraphics().Clear(Color.DeepSkyBlue)
+        Dim ChartGraphics As Graphics = panChart.CreateGraphics()
+        ChartGraphics.Clear(Color.DeepSkyBlue)
+        ChartGraphics.Dispose()
     End Sub
 End Class
 End Namespace
