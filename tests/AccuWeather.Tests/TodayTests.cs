@@ -1,4 +1,4 @@
-// The Pocket PC form's Today slots (A8) and links (A9) with the stand-ins of stubs/: the Today key as
+// The Pocket PC form's Today slots and links with the stand-ins of stubs/: the Today key as
 // stubs/TodayItem creates it, coredll.dll (libcoredll.so) and the /Windows browser and mail.
 using System;
 using System.Diagnostics;
@@ -70,7 +70,7 @@ namespace AccuWeather.Tests
 		ComboBox Combo { get { return Get<ComboBox>(F, "CityCombo"); } }
 
 		[Fact]
-		public void A8_FetchWritesOnlyItsOwnTodaySlot()
+		public void FetchWritesOnlyItsOwnTodaySlot()
 		{
 			SetValue("CityCount", 1);
 			SetValue("City0Name", "Newcastle, NSW");
@@ -83,7 +83,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A8_SettingsOkWritesFlagsAndSlotsDefaultFirst()
+		public void SettingsOkWritesFlagsAndSlotsDefaultFirst()
 		{
 			F = Open();
 			Call(F, "MnSettings_Click");
@@ -97,7 +97,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A8_UpdateModeRefreshesSlotsFromFeedOrCacheAndCloses()
+		public void UpdateModeRefreshesSlotsFromFeedOrCacheAndCloses()
 		{
 			Cities("NONE");
 			File.WriteAllText(ProgPath + "Newcastle, NSW", Today("OCN_AU_NSW_NEWCASTLE&metric=1"));
@@ -113,7 +113,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A9_LinksStartBrowserAndMail()
+		public void LinksStartBrowserAndMail()
 		{
 			if (!File.Exists("/Windows/iexplore.exe"))
 				Process.Start("ln", "-sfn " + Path.GetFullPath(ProgPath + "../../../../../stubs/Windows") + " /Windows").WaitForExit();

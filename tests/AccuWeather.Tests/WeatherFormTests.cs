@@ -40,7 +40,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A2_PickingCityShowsFeedAndWritesCache()
+		public void PickingCityShowsFeedAndWritesCache()
 		{
 			With("\n" + NSW + "0\n");
 			Combo.SelectedIndex = 0;
@@ -58,7 +58,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A2_FailedFetchFallsBackToCache()
+		public void FailedFetchFallsBackToCache()
 		{
 			File.WriteAllText(ProgPath + "Nowhere, XX", Sample(NswFeed).Replace("-32.93", "12.5"));
 			With("\nNowhere, XX\nNONE\n0\n");
@@ -68,7 +68,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A3_DayAndNightDetailAndBack()
+		public void DayAndNightDetailAndBack()
 		{
 			With("\n" + NSW + "0\n");
 			Combo.SelectedIndex = 0;
@@ -92,7 +92,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A4_SearchListsResultsOrShowsError()
+		public void SearchListsResultsOrShowsError()
 		{
 			F = Open();
 			Search("Newcastle");
@@ -109,7 +109,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A5_OkSavesShowsOnceOrRefuses()
+		public void OkSavesShowsOnceOrRefuses()
 		{
 			F = Open();
 			Search("Newcastle");
@@ -138,7 +138,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A6_UpdateCityAndUpdateAll()
+		public void UpdateCityAndUpdateAll()
 		{
 			string Feed = Sample(NswFeed);
 			With("\n" + NSW + "0\n" + ENG + "1\n");
@@ -158,7 +158,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A6_UpdateAllReportsPartialAndTotalFailure()
+		public void UpdateAllReportsPartialAndTotalFailure()
 		{
 			With("\n" + NSW + "0\nNowhere, XX\nNONE\n0\n");
 			Assert.Equal(new[] { "Could not get all cities weather data." }, Boxes(() => Call(F, "UpdateAllMn_Click")));
@@ -169,7 +169,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A7_SettingsBitsDefaultAndDelete()
+		public void SettingsBitsDefaultAndDelete()
 		{
 			With("Newcastle, NSW\n" + NSW + "0\n" + ENG + "3\nNowhere, XX\nNONE\n1\n");
 			Call(F, "MnSettings_Click");
@@ -195,7 +195,7 @@ namespace AccuWeather.Tests
 		}
 
 		[Fact]
-		public void A7_SettingsTodayRefreshFlags()
+		public void SettingsTodayRefreshFlags()
 		{
 			using (RegistryKey K = CreateTodayKey())
 				K.SetValue("Flags", ((15 * 10000 + 14 * 60 + 30) << 3) | 2);

@@ -19,7 +19,7 @@ public class LibraryTests
     }
 
     [Fact]
-    public void D1_EachDisplayPrintsItsValue()
+    public void EachDisplayPrintsItsValue()
     {
         Subject s = new Subject();
         new DisplayTempture(s); new DisplayHumidity(s); new DisplayPressure(s);
@@ -28,7 +28,7 @@ public class LibraryTests
     }
 
     [Fact]
-    public void D2_DeletedDisplayPrintsNothingMore()
+    public void DeletedDisplayPrintsNothingMore()
     {
         Subject s = new Subject();
         DisplayTempture t = new DisplayTempture(s); new DisplayHumidity(s);
@@ -38,7 +38,7 @@ public class LibraryTests
     }
 
     [Fact]
-    public void E1_GetWeatherInfoReadsTheCityJson()
+    public void GetWeatherInfoReadsTheCityJson()
     {
         var server = new WeatherServer.Server(0, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs/WeatherServer/data"));
         server.Start();
@@ -53,7 +53,7 @@ public class LibraryTests
     }
 
     [Fact]
-    public void E2_JsonRoundTripUsesDataMemberNames()
+    public void JsonRoundTripUsesDataMemberNames()
     {
         string json = JsonSerializerHelper.ToJsJson(new WeatherInfo { City = "福州", CityEn = "fuzhou", TodayWindForce = "3级" });
         Assert.Contains("\"city_en\":\"fuzhou\"", json);
@@ -72,7 +72,7 @@ public class LibraryTests
     const string Day = "<forecast_conditions><day_of_week data=\"Mon\"/><low data=\"22\"/><high data=\"30\"/><condition data=\"Sunny\"/></forecast_conditions>";
 
     [Fact]
-    public void F4_XmlReadFillsFieldsAndDefaults()
+    public void XmlReadFillsFieldsAndDefaults()
     {
         XML_Value_Class v = XML_Read_Class.Xml_Read(Feed("<humidity data=\"70%\"/>", Day + Day));
         Assert.Equal(new[] { "Fuzhou", "350000", "Rain", "26 ℃", "70%", "没有风向数据" }, new[] { v.CityInfo, v.PostalCodeData,
