@@ -57,7 +57,6 @@ namespace Weather
             if (e.Error != null)
                 return;
 
-            string username = e.UserState.ToString();
             var stream = e.Result;
 
             // The response is read in reads of up to 10 * 1024 = 10240 bytes, appended in order,
